@@ -53,6 +53,8 @@ Public Class Form1
             esep = Split(commtex, "<>")(6)
             If esep = "1" Then : Label1.Text = "Yazdırılıyor..." : Call yazdir() : End If
             If esep = "2" Then : Label1.Text = "Pdf Oluşturuluyor..." : Call pdfyap() : End If
+            Application.Exit()
+            Application.ExitThread()
         Catch
             MsgBox(Err.Description)
             Application.Exit()
@@ -67,14 +69,14 @@ Public Class Form1
             son = Split(commtex, "<>")(2)
             Dim dosya As String = Split(commtex, "<>")(3)
             Dim writi As String = Split(commtex, "<>")(4)
-            Dim dInfo As New IO.DirectoryInfo(Application.StartupPath + "\ddata\")
+            Dim dInfo As New IO.DirectoryInfo(Application.StartupPath + "/ddata/")
             Dim fileInfo As IO.FileInfo() = dInfo.GetFiles()
             Dim fInfo2 As IO.FileInfo
             ' With "1", every .pc file in ddata is printed in the order GetFiles returns.
             If sira = "1" Then
                 For Each fInfo2 In fileInfo
                     If fInfo2.Extension = ".pc" Then
-                        PictureBox1.Image = Image.FromFile(Application.StartupPath + "\ddata\" + fInfo2.Name)
+                        PictureBox1.Image = Image.FromFile(Application.StartupPath + "/ddata/" + fInfo2.Name)
                         PrintDoc.PrinterSettings.PrinterName = writi
                         PrintDoc.DefaultPageSettings = PrintDialog1.PrinterSettings.DefaultPageSettings
                         PrintDoc.Print()
@@ -86,7 +88,7 @@ Public Class Form1
                 ' prints, and a missing file stops the remaining pages.
                 If bas < 1 Then : bas = 1 : End If
                 For i = bas To son
-                    PictureBox1.Image = Image.FromFile(Application.StartupPath + "\ddata\" & i & ".pc")
+                    PictureBox1.Image = Image.FromFile(Application.StartupPath + "/ddata/" & i & ".pc")
                     PrintDoc.PrinterSettings.PrinterName = writi
                     PrintDoc.DefaultPageSettings = PrintDialog1.PrinterSettings.DefaultPageSettings
                     PrintDoc.Print()
@@ -108,19 +110,19 @@ Public Class Form1
             Dim dosya As String = Split(commtex, "<>")(3)
             Dim yol As String = Split(commtex, "<>")(4)
             Dim writi As String = Split(commtex, "<>")(5)
-            Dim dInfo As New IO.DirectoryInfo(Application.StartupPath + "\ddata\")
+            Dim dInfo As New IO.DirectoryInfo(Application.StartupPath + "/ddata/")
             Dim fileInfo As IO.FileInfo() = dInfo.GetFiles()
             Dim fInfo2 As IO.FileInfo
             Dim myImage As Gios.Pdf.PdfImage
             Dim myPage As Gios.Pdf.PdfPage
             For Each fInfo2 In fileInfo
                 If fInfo2.Extension = ".pc" Then
-                    PictureBox1.Image = Image.FromFile(Application.StartupPath + "\ddata\" + fInfo2.Name)
+                    PictureBox1.Image = Image.FromFile(Application.StartupPath + "/ddata/" + fInfo2.Name)
                     ' Each image is saved as a JPEG copy whose name adds ".jpg" to the .pc name.
                     ' NewImage reads that copy from disk.
-                    PictureBox1.Image.Save(Application.StartupPath + "\ddata\" + fInfo2.Name + ".jpg", Imaging.ImageFormat.Jpeg)
+                    PictureBox1.Image.Save(Application.StartupPath + "/ddata/" + fInfo2.Name + ".jpg", Imaging.ImageFormat.Jpeg)
 
-                    myImage = myPdfDocument.NewImage(Application.StartupPath + "\ddata\" + fInfo2.Name + ".jpg")
+                    myImage = myPdfDocument.NewImage(Application.StartupPath + "/ddata/" + fInfo2.Name + ".jpg")
                     myPage = myPdfDocument.NewPage()
                     myPage.Add(myImage, 0, 0, 200)
                     myPage.SaveToDocument()
@@ -133,7 +135,7 @@ Public Class Form1
                 ' saved.
                 For Each fInfo2 In dInfo.GetFiles()
                     If fInfo2.Extension = ".jpg" Then
-                        IO.File.Delete(Application.StartupPath + "\ddata\" + fInfo2.Name)
+                        IO.File.Delete(Application.StartupPath + "/ddata/" + fInfo2.Name)
                     End If
                 Next
             Catch
