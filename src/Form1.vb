@@ -21,17 +21,20 @@ Public Class Form1
         Try
             ' PictureBox1 uses AutoSize, so its size follows the loaded image.
             Dim ImageAspect As Single = PictureBox1.Width / PictureBox1.Height
-            Dim PaperAspect As Single = e.Graphics.VisibleClipBounds.Width / e.Graphics.VisibleClipBounds.Height
+            ' Mono reports VisibleClipBounds as empty when printing; the page bounds stand in then.
+            Dim PageArea As RectangleF = e.Graphics.VisibleClipBounds
+            If PageArea.IsEmpty Then PageArea = e.PageBounds
+            Dim PaperAspect As Single = PageArea.Width / PageArea.Height
             Dim have As Integer
             Dim licen As Integer
             If ImageAspect > PaperAspect Then
-                ImageWidth = e.Graphics.VisibleClipBounds.Width
+                ImageWidth = PageArea.Width
                 ImageHeight = ImageWidth / ImageAspect
-                licen = (e.Graphics.VisibleClipBounds.Height / 2) - (ImageHeight / 2)
+                licen = (PageArea.Height / 2) - (ImageHeight / 2)
             Else
-                ImageHeight = e.Graphics.VisibleClipBounds.Height
+                ImageHeight = PageArea.Height
                 ImageWidth = ImageHeight * ImageAspect
-                have = (e.Graphics.VisibleClipBounds.Width / 2) - (ImageWidth / 2)
+                have = (PageArea.Width / 2) - (ImageWidth / 2)
             End If
             e.Graphics.DrawImage(PictureBox1.Image, have, licen, ImageWidth, ImageHeight)
         Catch
