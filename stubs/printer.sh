@@ -6,7 +6,8 @@ set -eu
 out=${1:-/tmp/printed}
 mkdir -p "$out"
 sed -i "s|^Out .*|Out $out|; s|^#\?Label .*|Label 1|" /etc/cups/cups-pdf.conf
-pgrep -x cupsd >/dev/null || cupsd
-for i in $(seq 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.2; done
+running() { lpstat -r | grep -qx "scheduler is running"; }
+running || cupsd
+for i in $(seq 50); do running && break; sleep 0.2; done
 lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
