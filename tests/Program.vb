@@ -58,6 +58,7 @@ Module Program
     Sub WriteImage(folder As String, name As String, width As Integer, height As Integer, colour As Drawing.Color)
         Dim stride As Integer = (width * 3 + 3) And Not 3
         Dim data(54 + stride * height - 1) As Byte
+        ' BITMAPINFOHEADER: its size, width, height, one plane with 24 bits a pixel, no compression, data size.
         Dim header As Integer() = {40, width, height, &H180001, 0, stride * height}
         data(0) = AscW("B"c) : data(1) = AscW("M"c)
         BitConverter.GetBytes(data.Length).CopyTo(data, 2)
