@@ -41,7 +41,9 @@ Public Class Form1
         End Try
     End Sub
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        commtex = Command()
+        ' The fields as the caller passed them: Command() would keep the quotes around an argument
+        ' that holds a space.
+        commtex = String.Join(" ", My.Application.CommandLineArgs)
         ' With no arguments the program exits without printing or creating a PDF.
         If commtex = "" Then
             Application.Exit()

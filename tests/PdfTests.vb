@@ -1,12 +1,15 @@
 Public Class PdfTests
-    ''' <summary>Mode 2 makes one A4 page for each .pc image in ddata, and leaves no JPEG copy behind.</summary>
+    ''' <summary>
+    ''' Mode 2 makes one A4 page for each .pc image in ddata, here at a path with a space, and
+    ''' leaves no JPEG copy behind.
+    ''' </summary>
     <Fact>
     Public Sub MakesAnA4PageForEachImage()
         Dim folder As String = NewFolder()
         WriteImage(folder, "a.pc", 300, 200, Drawing.Color.Red)
         WriteImage(folder, "b.pc", 120, 360, Drawing.Color.Blue)
         WriteImage(folder, "c.pc", 50, 50, Drawing.Color.Green)
-        Dim pdf As String = Path.Combine(folder, "out.pdf")
+        Dim pdf As String = Path.Combine(folder, "my out.pdf")
         Assert.Equal(0, Run(folder, $"1<>1<>2<>doc<>x<>{pdf}<>2"))
 
         Dim info As String = Tool("pdfinfo", "-f", "1", "-l", "9", pdf).Output
