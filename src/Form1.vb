@@ -25,18 +25,18 @@ Public Class Form1
             Dim PageArea As RectangleF = e.Graphics.VisibleClipBounds
             If PageArea.IsEmpty Then PageArea = e.PageBounds
             Dim PaperAspect As Single = PageArea.Width / PageArea.Height
-            Dim have As Integer
-            Dim licen As Integer
+            Dim ImageLeft As Integer
+            Dim ImageTop As Integer
             If ImageAspect > PaperAspect Then
                 ImageWidth = PageArea.Width
                 ImageHeight = ImageWidth / ImageAspect
-                licen = (PageArea.Height / 2) - (ImageHeight / 2)
+                ImageTop = (PageArea.Height / 2) - (ImageHeight / 2)
             Else
                 ImageHeight = PageArea.Height
                 ImageWidth = ImageHeight * ImageAspect
-                have = (PageArea.Width / 2) - (ImageWidth / 2)
+                ImageLeft = (PageArea.Width / 2) - (ImageWidth / 2)
             End If
-            e.Graphics.DrawImage(PictureBox1.Image, have, licen, ImageWidth, ImageHeight)
+            e.Graphics.DrawImage(PictureBox1.Image, ImageLeft, ImageTop, ImageWidth, ImageHeight)
         Catch
         End Try
     End Sub
