@@ -50,14 +50,14 @@ Public Class Form1
             Application.ExitThread()
             Exit Sub
         End If
-        Dim esep As String
+        Dim mode As String
         Try
             ' Arguments are joined with "<>". Field 6 chooses the mode: 1 prints, 2 makes a PDF,
             ' and any other value does nothing. Fewer than seven fields raises an error, which is
             ' shown before exit.
-            esep = Split(commtex, "<>")(6)
-            If esep = "1" Then : Label1.Text = "Yazdırılıyor..." : Call yazdir() : End If
-            If esep = "2" Then : Label1.Text = "Pdf Oluşturuluyor..." : Call pdfyap() : End If
+            mode = Split(commtex, "<>")(6)
+            If mode = "1" Then : Label1.Text = "Yazdırılıyor..." : Call yazdir() : End If
+            If mode = "2" Then : Label1.Text = "Pdf Oluşturuluyor..." : Call pdfyap() : End If
             Application.Exit()
             Application.ExitThread()
         Catch
