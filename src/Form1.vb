@@ -73,7 +73,7 @@ Public Class Form1
             bas = Split(commtex, "<>")(1)
             son = Split(commtex, "<>")(2)
             Dim dosya As String = Split(commtex, "<>")(3)
-            Dim writi As String = Split(commtex, "<>")(4)
+            Dim yazici As String = Split(commtex, "<>")(4)
             Dim dInfo As New IO.DirectoryInfo(Application.StartupPath + "/ddata/")
             Dim fileInfo As IO.FileInfo() = dInfo.GetFiles()
             Dim fInfo2 As IO.FileInfo
@@ -82,7 +82,7 @@ Public Class Form1
                 For Each fInfo2 In fileInfo
                     If fInfo2.Extension = ".pc" Then
                         PictureBox1.Image = Image.FromFile(Application.StartupPath + "/ddata/" + fInfo2.Name)
-                        PrintDoc.PrinterSettings.PrinterName = writi
+                        PrintDoc.PrinterSettings.PrinterName = yazici
                         PrintDoc.DefaultPageSettings = PrintDialog1.PrinterSettings.DefaultPageSettings
                         PrintDoc.Print()
                     End If
@@ -94,7 +94,7 @@ Public Class Form1
                 If bas < 1 Then : bas = 1 : End If
                 For i = bas To son
                     PictureBox1.Image = Image.FromFile(Application.StartupPath + "/ddata/" & i & ".pc")
-                    PrintDoc.PrinterSettings.PrinterName = writi
+                    PrintDoc.PrinterSettings.PrinterName = yazici
                     PrintDoc.DefaultPageSettings = PrintDialog1.PrinterSettings.DefaultPageSettings
                     PrintDoc.Print()
                 Next
@@ -113,8 +113,8 @@ Public Class Form1
             bas = Split(commtex, "<>")(1)
             son = Split(commtex, "<>")(2)
             Dim dosya As String = Split(commtex, "<>")(3)
-            Dim yol As String = Split(commtex, "<>")(4)
-            Dim writi As String = Split(commtex, "<>")(5)
+            Dim yazici As String = Split(commtex, "<>")(4)
+            Dim yol As String = Split(commtex, "<>")(5)
             Dim dInfo As New IO.DirectoryInfo(Application.StartupPath + "/ddata/")
             Dim fileInfo As IO.FileInfo() = dInfo.GetFiles()
             Dim fInfo2 As IO.FileInfo
@@ -134,7 +134,7 @@ Public Class Form1
 
                 End If
             Next
-            myPdfDocument.SaveToFile(writi)
+            myPdfDocument.SaveToFile(yol)
             Try
                 ' This removes every .jpg in ddata. Deletion errors are ignored once the PDF is
                 ' saved.
